@@ -5,7 +5,7 @@
 ''' </summary>
 Public Class USForm
 
-    <System.Runtime.InteropServices.DllImportAttribute("KERNEL32.DLL", EntryPoint:="GetPrivateProfileString", CharSet:=System.Runtime.InteropServices.CharSet.Auto)> _
+    <System.Runtime.InteropServices.DllImportAttribute("KERNEL32.DLL", EntryPoint:="GetPrivateProfileString", CharSet:=System.Runtime.InteropServices.CharSet.Unicode)> _
     Private Shared Function GetPrivateProfileString( _
     ByVal lpAppName As String, _
     ByVal lpKeyName As String, _
@@ -15,7 +15,7 @@ Public Class USForm
     ByVal lpFilename As String) As Integer
     End Function
 
-    <System.Runtime.InteropServices.DllImportAttribute("KERNEL32.DLL", EntryPoint:="WritePrivateProfileString", CharSet:=System.Runtime.InteropServices.CharSet.Auto)> _
+    <System.Runtime.InteropServices.DllImportAttribute("KERNEL32.DLL", EntryPoint:="WritePrivateProfileString", CharSet:=System.Runtime.InteropServices.CharSet.Unicode)> _
     Private Shared Function WritePrivateProfileString( _
     ByVal lpAppName As String, _
     ByVal lpKeyName As String, _

@@ -10,9 +10,9 @@ Public Class USGrid
     ''' Win32 INI file API. WriteColWidth and AdjustColWidth store widths under section "ColWidth",
     ''' keyed by the grid's Name.
     ''' </summary>
-    <DllImport("KERNEL32.DLL", CharSet:=CharSet.Auto)> Private Shared Function GetPrivateProfileString(ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFilename As String) As Integer
+    <DllImport("KERNEL32.DLL", CharSet:=CharSet.Unicode)> Private Shared Function GetPrivateProfileString(ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFilename As String) As Integer
     End Function
-    <DllImport("KERNEL32.DLL", CharSet:=CharSet.Auto)> Private Shared Function WritePrivateProfileString(ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
+    <DllImport("KERNEL32.DLL", CharSet:=CharSet.Unicode)> Private Shared Function WritePrivateProfileString(ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
     End Function
 
     Private Function ReadIni(ByVal strFileName As String, ByVal strSection As String, ByVal strKey As String, Optional ByVal strDefault As String = "") As String

@@ -899,8 +899,8 @@ Public Class Util
                         End If
                     Else
                         moji = strSource.Substring(intWordStart, intCount - intWordStart)
-                        num += 1
                         ReDim Preserve strSet(num)
+                        num += 1
                         strSet(num - 1) = moji
 
                     End If
