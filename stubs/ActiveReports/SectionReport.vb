@@ -4,6 +4,13 @@ Imports GrapeCity.ActiveReports.SectionReportModel
 
 Public Class SectionReport
     Inherits System.ComponentModel.Component
+    Implements System.ComponentModel.ISupportInitialize
+
+    Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+    End Sub
+
+    Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+    End Sub
 
     Public Class FetchEventArgs
         Inherits EventArgs
