@@ -205,8 +205,17 @@ Public Module PrintExtension
             pd.DefaultPageSettings.Margins = New System.Drawing.Printing.Margins(0, 0, 0, 0)
             Dim index As Integer = 0
             AddHandler pd.PrintPage, Sub(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs)
-                                         e.Graphics.PageUnit = GraphicsUnit.Display
-                                         document.Pages(index).Draw(e.Graphics, 100, PointF.Empty)
+                                         ' The page is drawn as the viewer draws it, then put on the paper.
+                                         Dim page As Document.Page = document.Pages(index)
+                                         Using bmp As New Bitmap(CInt(page.Width * 150), CInt(page.Height * 150))
+                                             bmp.SetResolution(150, 150)
+                                             Using g As Graphics = Graphics.FromImage(bmp)
+                                                 g.Clear(Color.White)
+                                                 page.Draw(g, 150, PointF.Empty)
+                                             End Using
+                                             e.Graphics.PageUnit = GraphicsUnit.Display
+                                             e.Graphics.DrawImage(bmp, 0, 0, page.Width * 100, page.Height * 100)
+                                         End Using
                                          index += 1
                                          e.HasMorePages = index < document.Pages.Count
                                      End Sub
