@@ -291,6 +291,17 @@ Public Class GridTextCell
 
     End Property
 
+    Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
+        ' Mono's text box cell edits with a control of its own, kept in this field, whatever
+        ' EditType says; handing it a GridTextEditingControl keeps the key filter and Enter there.
+        Dim fld As Reflection.FieldInfo = GetType(DataGridViewTextBoxCell).GetField("editingControl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim ctl As Control = If(fld Is Nothing, Nothing, CType(fld.GetValue(Me), Control))
+        If fld IsNot Nothing AndAlso (Not TypeOf ctl Is GridTextEditingControl OrElse ctl.IsDisposed) Then
+            fld.SetValue(Me, New GridTextEditingControl() With {.BorderStyle = BorderStyle.None})
+        End If
+        MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+    End Sub
+
 End Class
 
 '-------------------------------------------------------------

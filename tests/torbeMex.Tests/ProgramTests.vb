@@ -78,6 +78,26 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
+    Public Sub J3_GridCellsEditWithTheKeyFilterOfTheirColumn()
+        Dim frm As frmMain = Ui.StartMain()
+        Try
+            frm.Grid.Focus()
+            frm.Grid.CurrentCell = frm.Grid(2, 0)
+            frm.Grid.BeginEdit(True)
+            Dim ctl As GridTextEditingControl = Assert.IsType(Of GridTextEditingControl)(frm.Grid.EditingControl)
+            Assert.Equal("99999", CStr(ctl.Tag))
+            Dim letter As New KeyPressEventArgs("a"c)
+            Ui.CallPrivate(frm, "GridText_KeyPress", ctl, letter)
+            Assert.True(letter.Handled)
+            Dim digit As New KeyPressEventArgs("7"c)
+            Ui.CallPrivate(frm, "GridText_KeyPress", ctl, digit)
+            Assert.False(digit.Handled)
+        Finally
+            Ui.CloseMain(frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J3_UnknownCodesAskAndNoKeepsTheField()
         Dim frm As frmMain = Ui.StartMain()
         Try
