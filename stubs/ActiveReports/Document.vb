@@ -116,6 +116,18 @@ Namespace Document
             Me.Number = number
         End Sub
 
+        ''' <summary>The page drawn on a white picture of dpi pixels per inch, enlarged by zoom, for the viewer and the printer.</summary>
+        Public Function ToBitmap(ByVal dpi As Single, ByVal zoom As Single) As Bitmap
+            Dim bmp As New Bitmap(CInt(Width * dpi * zoom), CInt(Height * dpi * zoom))
+            bmp.SetResolution(dpi, dpi)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(Color.White)
+                g.ScaleTransform(zoom, zoom)
+                Draw(g, dpi, PointF.Empty)
+            End Using
+            Return bmp
+        End Function
+
         ''' <summary>Draws the page at scale units per inch, its top-left corner at origin.</summary>
         Public Sub Draw(ByVal g As Graphics, ByVal scale As Single, ByVal origin As PointF)
             For Each item As PageItem In Items

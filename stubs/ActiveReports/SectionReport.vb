@@ -33,6 +33,7 @@ Public Class SectionReport
     Private _y As Single
     Private _bottom As Single
     Private _inGroup As Boolean
+    Private _baseStyle As String
 
     Private Function Find(Of T As Section)() As T
         For Each s As Section In Sections
@@ -48,6 +49,10 @@ Public Class SectionReport
         Document.Pages.Clear()
         _page = Nothing
         _inGroup = False
+        _baseStyle = ""
+        For Each rule As DDCssLib.StyleSheetRule In StyleSheet
+            If rule.Name = "Normal" Then _baseStyle = rule.Text
+        Next
         Dim gh As GroupHeader = Find(Of GroupHeader)()
         Dim gf As GroupFooter = Find(Of GroupFooter)()
         Dim values As Dictionary(Of String, Object) = Nothing
@@ -128,12 +133,8 @@ Public Class SectionReport
 
     Private Sub Draw(ByVal section As Section, ByVal values As Dictionary(Of String, Object))
         If section Is Nothing Then Return
-        Dim baseStyle As String = ""
-        For Each rule As DDCssLib.StyleSheetRule In StyleSheet
-            If rule.Name = "Normal" Then baseStyle = rule.Text
-        Next
         For Each ctl As ARControl In section.Controls
-            ctl.Render(_page, PageSettings.Margins.Left, _y, values, baseStyle)
+            ctl.Render(_page, PageSettings.Margins.Left, _y, values, _baseStyle)
         Next
         _y += section.Height
     End Sub
@@ -207,12 +208,7 @@ Public Module PrintExtension
             AddHandler pd.PrintPage, Sub(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs)
                                          ' The page is drawn as the viewer draws it, then put on the paper.
                                          Dim page As Document.Page = document.Pages(index)
-                                         Using bmp As New Bitmap(CInt(page.Width * 150), CInt(page.Height * 150))
-                                             bmp.SetResolution(150, 150)
-                                             Using g As Graphics = Graphics.FromImage(bmp)
-                                                 g.Clear(Color.White)
-                                                 page.Draw(g, 150, PointF.Empty)
-                                             End Using
+                                         Using bmp As Bitmap = page.ToBitmap(150, 1)
                                              e.Graphics.PageUnit = GraphicsUnit.Display
                                              e.Graphics.DrawImage(bmp, 0, 0, page.Width * 100, page.Height * 100)
                                          End Using

@@ -112,13 +112,7 @@ Namespace Viewer.Win
             Dim page As Document.Page = _document.Pages(_currentPage - 1)
             Dim zoom As Single = ReportViewer.Zoom
             If zoom <= 0 Then zoom = Math.Max(0.1F, (_scroll.ClientSize.Width - 40) / (page.Width * 96))
-            Dim bmp As New Bitmap(CInt(page.Width * 96 * zoom), CInt(page.Height * 96 * zoom))
-            bmp.SetResolution(96, 96)
-            Using g As Graphics = Graphics.FromImage(bmp)
-                g.Clear(Color.White)
-                g.ScaleTransform(zoom, zoom)
-                page.Draw(g, 96, PointF.Empty)
-            End Using
+            Dim bmp As Bitmap = page.ToBitmap(96, zoom)
             If _canvas.Image IsNot Nothing Then _canvas.Image.Dispose()
             _canvas.Image = bmp
             _canvas.Size = bmp.Size
