@@ -177,6 +177,28 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
+    Public Sub J4_LoadedLinesAreDrawnInTheGrid()
+        Dim frm As frmMain = Ui.StartMain()
+        Try
+            frm.radUpdate.Checked = True
+            Ui.EnterText(frm, frm.txtJuchuNo, "9003")
+            Dim cell As Rectangle = frm.Grid.GetCellDisplayRectangle(1, 1, False)
+            Using bmp As New Bitmap(frm.Grid.Width, frm.Grid.Height)
+                frm.Grid.DrawToBitmap(bmp, New Rectangle(Point.Empty, bmp.Size))
+                Dim dark As Integer = 0
+                For x As Integer = cell.Left + 2 To cell.Right - 3
+                    For y As Integer = cell.Top + 2 To cell.Bottom - 3
+                        If bmp.GetPixel(x, y).GetBrightness() < 0.5 Then dark += 1
+                    Next
+                Next
+                Assert.True(dark > 20, "text pixels in 大自然水's cell: " & dark)
+            End Using
+        Finally
+            Ui.CloseMain(frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J5_ReferenceSavesACopyUnderANewNumber()
         Dim frm As frmMain = Ui.StartMain()
         Try
