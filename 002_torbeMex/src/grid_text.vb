@@ -291,6 +291,13 @@ Public Class GridTextCell
 
     End Property
 
+    Public Overrides Function ParseFormattedValue(ByVal formattedValue As Object, ByVal cellStyle As DataGridViewCellStyle, ByVal formattedValueTypeConverter As System.ComponentModel.TypeConverter, ByVal valueTypeConverter As System.ComponentModel.TypeConverter) As Object
+        ' The cells take values of any type, so the edited text is kept as typed ("1,230"), as on
+        ' Windows; Mono would parse it with the type of the value already in the cell.
+        If ValueType Is GetType(Object) Then Return formattedValue
+        Return MyBase.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter)
+    End Function
+
     Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As DataGridViewCellStyle)
         ' Mono's text box cell edits with a control of its own, kept in this field, whatever
         ' EditType says; handing it a GridTextEditingControl keeps the key filter and Enter there.

@@ -201,6 +201,19 @@ Public Class USGrid
         MyBase.OnPaint(e)
     End Sub
 
+    Public Overrides Function BeginEdit(ByVal selectAll As Boolean) As Boolean
+        ' With EditOnEnter a cell is edited only while the grid has the focus, and from when it gets
+        ' it, as on Windows; Mono would begin as soon as a cell becomes current.
+        If EditMode = DataGridViewEditMode.EditOnEnter AndAlso Not ContainsFocus Then Return False
+        Return MyBase.BeginEdit(selectAll)
+    End Function
+
+    Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
+        MyBase.OnEnter(e)
+        ' Mono raises Enter before the grid has the focus, so the edit begins once it has it.
+        If EditMode = DataGridViewEditMode.EditOnEnter Then BeginInvoke(New MethodInvoker(Sub() BeginEdit(True)))
+    End Sub
+
     ''' <summary>
     ''' Overwritten by every Get. The property always reflects the actual row count.
     ''' </summary>

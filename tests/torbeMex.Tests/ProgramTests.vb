@@ -98,6 +98,26 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
+    Public Sub J3_EnterOnThePriceOfATypedLineMovesToTheNextLine()
+        Dim frm As frmMain = Ui.StartMain()
+        Try
+            frm.Grid.Focus()
+            Application.DoEvents()
+            Ui.TypeInCell(frm, "1")
+            Ui.TypeInCell(frm, Nothing)
+            Ui.TypeInCell(frm, "4")
+            Ui.TypeInCell(frm, Nothing)
+            Assert.Equal(New Point(4, 0), frm.Grid.CurrentCellAddress)
+            Ui.TypeInCell(frm, Nothing)
+            Assert.Equal(New Point(0, 1), frm.Grid.CurrentCellAddress)
+            Assert.Equal({"1", "袋", "1,230", "4,920"}, {CStr(frm.Grid(0, 0).FormattedValue), CStr(frm.Grid(3, 0).FormattedValue), CStr(frm.Grid(4, 0).FormattedValue), CStr(frm.Grid(5, 0).FormattedValue)})
+            Assert.Equal(4920D, CDec(frm.txtSumKingaku.Value))
+        Finally
+            Ui.CloseMain(frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J3_UnknownCodesAskAndNoKeepsTheField()
         Dim frm As frmMain = Ui.StartMain()
         Try
@@ -171,6 +191,24 @@ Public Class ProgramTests
             Ui.Answering(Sub() ok = Ui.EnterText(frm, frm.txtJuchuNo, "77"), DialogResult.OK)
             Assert.False(ok)
             Assert.Equal({"指定された受注No.は存在しません"}, Ui.Messages.ToArray())
+        Finally
+            Ui.CloseMain(frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J4_ALoadedCodeStaysThroughEditing()
+        Dim frm As frmMain = Ui.StartMain()
+        Try
+            frm.radUpdate.Checked = True
+            Ui.EnterText(frm, frm.txtJuchuNo, "9001")
+            frm.Grid.Focus()
+            Application.DoEvents()
+            Assert.Equal("AMC001", frm.Grid.EditingControl.Text)
+            frm.Grid.CurrentCell = frm.Grid(2, 1)
+            Assert.Equal("AMC001", frm.Grid(0, 0).Value)
+            Save(frm)
+            Assert.Equal("AMC001", Rows(9001)(0)("SYOHINCD"))
         Finally
             Ui.CloseMain(frm)
         End Try

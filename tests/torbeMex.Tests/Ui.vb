@@ -73,6 +73,16 @@ Module Ui
         Return ok
     End Function
 
+    ''' <summary>Types text (Nothing: no keys) into the cell that frmMain's grid is editing and presses Enter.</summary>
+    Public Sub TypeInCell(ByVal frm As torbeMex.frmMain, ByVal text As String)
+        Dim ctl As TextBox = CType(frm.Grid.EditingControl, TextBox)
+        If text IsNot Nothing Then
+            ctl.Text = text
+            ctl.Modified = True
+        End If
+        CallPrivate(frm, "GridText_PreviewKeyDown", ctl, New PreviewKeyDownEventArgs(Keys.Enter))
+    End Sub
+
     ''' <summary>Opens frmMain as the program starts it.</summary>
     Public Function StartMain() As torbeMex.frmMain
         Dim frm As New torbeMex.frmMain()
