@@ -551,9 +551,11 @@ e:
         Dim index As Integer
 
         If Grid.MaxRows < 1 Then Exit Sub
-        ' Walks from the end because each removal shrinks SelectedRows.
-        For i As Integer = Grid.SelectedRows.Count - 1 To 0 Step -1
-            index = Grid.SelectedRows(i).Index
+        ' The selected rows are taken before any goes: removing the current row moves the current
+        ' cell, which can change the selection.
+        Dim selected() As DataGridViewRow = Grid.SelectedRows.Cast(Of DataGridViewRow)().ToArray()
+        For i As Integer = selected.Length - 1 To 0 Step -1
+            index = selected(i).Index
             Grid.Rows.RemoveAt(index)
         Next
 

@@ -208,6 +208,44 @@ Public Class USGrid
         Return MyBase.BeginEdit(selectAll)
     End Function
 
+    ''' <summary>
+    ''' CellMouseClick as the base raises it, and for a click in a row header (column -1) where the
+    ''' base leaves it out, as Mono's does.
+    ''' </summary>
+    Public Shadows Event CellMouseClick As DataGridViewCellMouseEventHandler
+    Private cellMouseClicked As Boolean
+
+    Protected Overrides Sub OnCellMouseClick(ByVal e As DataGridViewCellMouseEventArgs)
+        cellMouseClicked = True
+        MyBase.OnCellMouseClick(e)
+        RaiseEvent CellMouseClick(Me, e)
+    End Sub
+
+    Protected Overrides Sub OnMouseClick(ByVal e As System.Windows.Forms.MouseEventArgs)
+        cellMouseClicked = False
+        MyBase.OnMouseClick(e)
+        Dim hit As HitTestInfo = HitTest(e.X, e.Y)
+        If Not cellMouseClicked AndAlso hit.Type = DataGridViewHitTestType.RowHeader Then
+            RaiseEvent CellMouseClick(Me, New DataGridViewCellMouseEventArgs(-1, hit.RowIndex, e.X, e.Y, e))
+        End If
+    End Sub
+
+    Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
+        ' Only the left button selects and moves the current cell, as on Windows; a right click keeps
+        ' the selection for a row menu.
+        If e.Button = MouseButtons.Left Then MyBase.OnMouseDown(e)
+    End Sub
+
+    Protected Overrides Sub OnRowsRemoved(ByVal e As DataGridViewRowsRemovedEventArgs)
+        MyBase.OnRowsRemoved(e)
+        ' An editor that sits in the grid itself, as Mono's does, stays where its cell stood before
+        ' the rows went, so it is put back on the cell. On Windows it sits in a panel that the grid
+        ' lays out.
+        If IsCurrentCellInEditMode AndAlso EditingControl.Parent Is Me Then
+            CurrentCell.PositionEditingControl(True, True, GetCellDisplayRectangle(CurrentCell.ColumnIndex, CurrentCell.RowIndex, False), ClientRectangle, CurrentCell.InheritedStyle, False, False, False, False)
+        End If
+    End Sub
+
     Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
         MyBase.OnEnter(e)
         ' Mono raises Enter before the grid has the focus, so the edit begins once it has it.

@@ -290,6 +290,34 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
+    Public Sub J6_RightClickOnARowHeaderOpensTheMenuAndDeletesTheSelectedLines()
+        Dim frm As frmMain = Ui.StartMain()
+        Try
+            frm.radUpdate.Checked = True
+            Ui.EnterText(frm, frm.txtJuchuNo, "9003")
+            frm.Grid.Focus()
+            Application.DoEvents()
+            frm.Grid.ClearSelection()
+            frm.Grid.Rows(0).Selected = True
+            frm.Grid.Rows(2).Selected = True
+            Dim click As New MouseEventArgs(MouseButtons.Right, 1, 10, frm.Grid.GetRowDisplayRectangle(3, False).Top + 5, 0)
+            Ui.CallPrivate(frm.Grid, "OnMouseDown", click)
+            Ui.CallPrivate(frm.Grid, "OnMouseClick", click)
+            Assert.True(frm.ContextMenuStrip1.Visible)
+            Assert.False(frm.cmnuInsert.Enabled)
+            Assert.False(frm.cmnuPaste.Enabled)
+            frm.ContextMenuStrip1.Close()
+            frm.cmnuDelete.PerformClick()
+            Assert.Equal({"ABW002", "AJW004", "AJW005-HB1"}, Enumerable.Range(0, frm.Grid.MaxRows).Select(Function(r) CStr(frm.Grid(0, r).Value)).ToArray())
+            Assert.Equal(60021D, CDec(frm.txtSumSuryo.Value))
+            Assert.Equal(6002100D, CDec(frm.txtSumKingaku.Value))
+            Assert.True(frm.Grid.GetCellDisplayRectangle(frm.Grid.CurrentCellAddress.X, frm.Grid.CurrentCellAddress.Y, False).Contains(frm.Grid.EditingControl.Location), "the editor stands on its cell")
+        Finally
+            Ui.CloseMain(frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J7_CancelClearsAfterConfirmationAndExitAsks()
         Dim frm As frmMain = Ui.StartMain()
         Try
