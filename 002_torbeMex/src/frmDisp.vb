@@ -125,12 +125,14 @@ Public Class frmDisp
             Dim indexRect As Rectangle = e.CellBounds
             indexRect.Inflate(-2, -2)
             'EメソッドではTextRenderer.DrawText
-            TextRenderer.DrawText(e.Graphics,
-                "No.",
-                New Font("ＭＳ 明朝", 12, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte)),
-                indexRect,
-                e.CellStyle.ForeColor,
-                TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
+            Using noFont As New Font("ＭＳ 明朝", 12, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
+                TextRenderer.DrawText(e.Graphics,
+                    "No.",
+                    noFont,
+                    indexRect,
+                    e.CellStyle.ForeColor,
+                    TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
+            End Using
 
             ' Stops the default header painting from covering "No.".
             e.Handled = True
@@ -217,6 +219,7 @@ Public Class frmDisp
             .RowHeadersVisible = True
 
         End With
+        g.Dispose()
     End Sub
 
 
@@ -244,7 +247,7 @@ Public Class frmDisp
             Rpt = New arMain
             ' The report pages are generated before the print call.
             Rpt.Run(False)
-            Rpt.Document.Printer.PrinterSettings.PrintRange = Drawing.Printing.PrintRange.SomePages
+            Rpt.Document.Printer.PrinterSettings.PrintRange = Drawing.Printing.PrintRange.AllPages
             GrapeCity.ActiveReports.PrintExtension.Print(Rpt.Document, False, False, False)
 
 

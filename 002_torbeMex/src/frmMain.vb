@@ -120,6 +120,7 @@ Public Class frmMain
         Grid.Columns(COL_TANKA).Width = 90
         Grid.Columns(COL_KINGAKU).Width = 120
         Grid.RowHeadersVisible = True
+        g.Dispose()
 
     End Sub
 #Region "CHECK DATA"
@@ -643,13 +644,14 @@ e:
         If Not btnUpdate.Enabled Then Exit Sub
         Try
             Grid.CurrentCell = Grid(COL_SYOHINCD, 0)
-            ' Runs the name lookups silently, so unknown codes do not prompt at save time. At
-            ' least one detail line is then required.
+            ' Runs the name lookups silently, so unknown codes do not prompt at save time. Every
+            ' box is then checked in tab order, and the grid needs at least one detail line.
             SwEnter = 3
             CheckTanto()
             CheckJUCHUCD()
             SwEnter = 0
-            If Not CheckInputMeisai() Then Exit Sub
+            If Not CheckAllData(Me, 3) Then Exit Sub
+            If Not CheckGridAllData() Then Exit Sub
             MSG = "登録します。よろしいですか？"
             If MessageBox.Show(MSG, Me.Text, MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Cancel Then
                 Exit Sub
@@ -669,6 +671,8 @@ e:
             If Commands = 1 Then frmDisp.Dispdata()
             Call InitDisp()
         Catch ex As Exception
+            Me.Enabled = True
+            Me.Cursor = System.Windows.Forms.Cursors.Default
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, Me.Text)
         End Try
     End Sub
@@ -719,9 +723,10 @@ e:
             e.Paint(e.ClipBounds, DataGridViewPaintParts.All)
             Dim rect As Rectangle = e.CellBounds
             rect.Inflate(-2, -2)
-            TextRenderer.DrawText(e.Graphics, "No.", New Font("ＭＳ 明朝", 12, FontStyle.Regular, _
-                GraphicsUnit.Point, 128), rect, _
-                e.CellStyle.ForeColor, TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
+            Using noFont As New Font("ＭＳ 明朝", 12, FontStyle.Regular, GraphicsUnit.Point, 128)
+                TextRenderer.DrawText(e.Graphics, "No.", noFont, rect, _
+                    e.CellStyle.ForeColor, TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
+            End Using
             e.Handled = True
         End If
     End Sub
@@ -1012,6 +1017,7 @@ e:
             Next
             Return True
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, Me.Text)
             Return False
         End Try
     End Function
@@ -1022,7 +1028,7 @@ e:
         If aMode Then
             Dim rpt As GrapeCity.ActiveReports.SectionReport = New arMain1
             rpt.Run(False)
-            rpt.Document.Printer.PrinterSettings.PrintRange = System.Drawing.Printing.PrintRange.SomePages
+            rpt.Document.Printer.PrinterSettings.PrintRange = System.Drawing.Printing.PrintRange.AllPages
             GrapeCity.ActiveReports.PrintExtension.Print(rpt.Document, False, False, False)
         Else
             Dim frm As New frmPreview()

@@ -42,6 +42,7 @@ Module mdlGridText
         grid.Columns(col).SortMode = DataGridViewColumnSortMode.NotSortable
         Dim gg As Drawing.Graphics = grid.CreateGraphics()
         Dim mes As Drawing.SizeF = gg.MeasureString(StrDup(wid + 1, "X"), grid.Font)
+        gg.Dispose()
         grid.Columns(col).Width = CInt(mes.Width)
         If wid = 0 Then grid.Columns(col).Visible = False
         If Mid(item, 1, 1) = "D" Or Mid(item, 1, 1) = "M" Then
@@ -353,7 +354,7 @@ Public Class GridTextEditingControl
 
         End If
 
-        Return False
+        Return MyBase.ProcessCmdKey(msg, keydata)
 
     End Function
 

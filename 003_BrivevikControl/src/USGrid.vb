@@ -356,8 +356,9 @@ Public Class USGrid
             i = 1
             ptr = 1
             Do
-                ' Stored widths beyond the column count are ignored.
-                If i > Me.ColumnCount Then
+                ' Stored widths beyond the column count are ignored, and columns beyond the
+                ' stored widths keep theirs: ptr is 0 once the last width has been read.
+                If i > Me.ColumnCount Or ptr = 0 Then
                     Exit Do
                 End If
                 buff = ParseStringX(ptr, CStr(strVal), ",")
@@ -380,18 +381,18 @@ Public Class USGrid
     End Function
 
     Public Sub ActivateCell(ByVal colIndex As Integer, ByVal rowIndex As Integer)
+        Dim oldMode As DataGridViewEditMode = EditMode
         Try
-            Dim oldMode As DataGridViewEditMode
-            oldMode = EditMode
-            ' The mode is switched before CurrentCell is set and restored after BeginEdit, so the
-            ' edit starts here whatever the grid's usual mode. BeginEdit(True) selects the whole
-            ' content.
+            ' The mode is switched before CurrentCell is set and restored after BeginEdit, also
+            ' for a cell that does not exist, so the edit starts here whatever the grid's usual
+            ' mode. BeginEdit(True) selects the whole content.
             Me.EditMode = DataGridViewEditMode.EditProgrammatically
             Me.CurrentCell = Me.Rows(rowIndex).Cells(colIndex)
             Me.BeginEdit(True)
-            Me.EditMode = oldMode
         Catch ex As Exception
 
+        Finally
+            Me.EditMode = oldMode
         End Try
 
     End Sub

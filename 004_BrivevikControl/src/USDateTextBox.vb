@@ -212,12 +212,15 @@ Public Class USDateTextBox
     End Property
 
     Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
-        If me_Masked And e.KeyCode = Keys.Delete Then
+        If me_Masked And e.KeyCode = Keys.Delete And Not Me.ReadOnly Then
             Dim str As String = MyBase.Text
-            For i As Integer = Me.SelectionStart + 1 To Me.SelectionStart + MyBase.SelectionLength
+            Dim pos As Integer = Me.SelectionStart
+            For i As Integer = pos + 1 To pos + MyBase.SelectionLength
                 If Mid(str, i, 1) <> "/" And Mid(str, i, 1) <> "." Then Mid$(str, i, 1) = "_"
             Next
             MyBase.Text = str
+            ' Restored because assigning Text moves the caret to the start.
+            Me.SelectionStart = pos
             MyBase.SelectionLength = 0
             Me.Modified = True
             e.Handled = True
@@ -230,19 +233,19 @@ Public Class USDateTextBox
     ''' フォーカス喪失時の処理
     ''' </summary>
     Protected Overrides Sub OnLeave(e As EventArgs)
-        ' A read-only box returns before MyBase.OnLeave, so its text is not reformatted and the
-        ' base leave handling is skipped.
-        If Me.ReadOnly Then Return
+        ' A read-only box only runs the base leave handling; its text is not reformatted.
+        If Me.ReadOnly Then
+            MyBase.OnLeave(e)
+            Return
+        End If
         Dim mdy As Boolean
         Dim flgModified As Boolean = Me.Modified
 
         mdy = False
         Dim d As DateTime = Util.String2Date(MyBase.Text, me_DefYear, mdy)
         If Not mdy Then
-            ' Text that does not parse is left as it stands and also becomes the fallback text
-            ' used when a later value is rejected.
-            me_InitText = MyBase.Text
-            MyBase.Text = me_InitText
+            ' Text that does not parse is left as it stands; the fallback text used when a later
+            ' value is rejected stays the initial text.
         ElseIf me_MinDate > d.ToString("yyyy/MM/dd") Then
             MyBase.Text = me_InitText
         ElseIf me_MaxDate <> "" And me_MaxDate < d.ToString("yyyy/MM/dd") Then

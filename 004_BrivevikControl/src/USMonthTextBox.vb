@@ -156,17 +156,19 @@ Public Class USMonthTextBox
     End Property
 
     Protected Overrides Sub OnKeyDown(ByVal e As System.Windows.Forms.KeyEventArgs)
-        If me_Masked And e.KeyCode = Keys.Delete Then
+        If me_Masked And e.KeyCode = Keys.Delete And Not Me.ReadOnly Then
             Dim s As String = MyBase.Text
             Dim i As Integer
+            Dim pos As Integer = Me.SelectionStart
             ' SelectionStart is zero-based and Mid is one-based, hence the +1; separators are kept
             ' so the mask stays aligned.
-            For i = Me.SelectionStart + 1 To Me.SelectionStart + MyBase.SelectionLength
+            For i = pos + 1 To pos + MyBase.SelectionLength
                 If Mid(s, i, 1) <> "/" And Mid(s, i, 1) <> "." Then
                     Mid(s, i, 1) = "_"
                 End If
             Next
             MyBase.Text = s
+            Me.SelectionStart = pos
             MyBase.SelectionLength = 0
             Me.Modified = True
             e.Handled = True
@@ -175,7 +177,10 @@ Public Class USMonthTextBox
     End Sub
 
     Protected Overrides Sub OnLeave(ByVal e As System.EventArgs)
-        If Me.ReadOnly Then Return
+        If Me.ReadOnly Then
+            MyBase.OnLeave(e)
+            Return
+        End If
         ' Modified is saved and restored so that reformatting on leave does not by itself mark the
         ' field as changed.
         Dim bModified As Boolean = Me.Modified

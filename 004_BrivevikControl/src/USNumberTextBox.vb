@@ -173,6 +173,7 @@ Public Class USNumberTextBox
 	Protected Overrides Sub OnLeave(ByVal e As EventArgs)
 
 		If MyBase.ReadOnly Then
+			MyBase.OnLeave(e)
 			Return
 		End If
 		' Assigning Text below resets Modified, so the earlier state is kept and restored
@@ -272,7 +273,9 @@ Public Class USNumberTextBox
 
 			ElseIf Not IsNumeric(strNext) Then
 				e.Handled = True
-			ElseIf CDec(strNext) < me_MinValue Or CDec(strNext) > me_MaxValue Then
+			ElseIf (CDec(strNext) < me_MinValue And CDec(strNext) < 0) Or CDec(strNext) > me_MaxValue Then
+				' A value from 0 up may still grow into range as more digits are typed, so only
+				' a negative value below the minimum is refused here; OnLeave clears the rest.
 				e.Handled = True
 			End If
 

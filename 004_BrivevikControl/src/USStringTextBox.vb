@@ -112,6 +112,7 @@ Public Class USStringTextBox
 
     Protected Overrides Sub OnLeave(ByVal e As System.EventArgs)
         If Me.ReadOnly Then
+            MyBase.OnLeave(e)
             Return
         End If
 

@@ -892,11 +892,11 @@ Public Class Util
 
                         If moji.StartsWith("""") AndAlso moji.EndsWith("""") Then
                             moji = moji.Substring(1, moji.Length - 2)
-
-                            ReDim Preserve strSet(num)
-                            num += 1
-                            strSet(num - 1) = moji
                         End If
+
+                        ReDim Preserve strSet(num)
+                        num += 1
+                        strSet(num - 1) = moji
                     Else
                         moji = strSource.Substring(intWordStart, intCount - intWordStart)
                         ReDim Preserve strSet(num)
@@ -1005,10 +1005,9 @@ Public Class Util
             ' generation is kept.
             If Dir(strFileName) <> "" Then
                 If FileLen(strFileName) > intSize And intSize > 0 Then
-                    ' The backup name is everything up to and including the first "." anywhere in
-                    ' the path, plus "bak". "C:\log\app.log" gives "C:\log\app.bak", but a dot in
-                    ' a folder name cuts the name there.
-                    strChangeFName = Microsoft.VisualBasic.Left(strFileName, InStr(strFileName, ".")) & "bak"
+                    ' The backup name is the file name with its extension replaced by "bak", or
+                    ' added when it has none: "C:\log\app.log" gives "C:\log\app.bak".
+                    strChangeFName = System.IO.Path.ChangeExtension(strFileName, "bak")
                     If Dir(strChangeFName) <> "" Then
                         Kill(strChangeFName)
                     End If
@@ -1029,7 +1028,9 @@ Public Class Util
 
         Catch ex As Exception
 
-            ' Failures come back as text rather than as an exception; "" means success.
+            ' Failures come back as text rather than as an exception; "" means success. A file
+            ' left open by a failed write is closed first.
+            FileClose(intFileNo)
             Return Err.Description
 
         End Try

@@ -204,7 +204,15 @@ Public Module PrintExtension
             Dim first As Document.Page = document.Pages(0)
             pd.DefaultPageSettings.Landscape = first.Width > first.Height
             pd.DefaultPageSettings.Margins = New System.Drawing.Printing.Margins(0, 0, 0, 0)
+            ' A page range prints the pages from FromPage to ToPage of the document's printer settings.
+            Dim settings As System.Drawing.Printing.PrinterSettings = document.Printer.PrinterSettings
             Dim index As Integer = 0
+            Dim last As Integer = document.Pages.Count - 1
+            If settings.PrintRange = System.Drawing.Printing.PrintRange.SomePages Then
+                index = settings.FromPage - 1
+                last = Math.Min(settings.ToPage, document.Pages.Count) - 1
+            End If
+            If index < 0 OrElse index > last Then Return False
             AddHandler pd.PrintPage, Sub(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs)
                                          ' The page is drawn as the viewer draws it, then put on the paper.
                                          Dim page As Document.Page = document.Pages(index)
@@ -213,7 +221,7 @@ Public Module PrintExtension
                                              e.Graphics.DrawImage(bmp, 0, 0, page.Width * 100, page.Height * 100)
                                          End Using
                                          index += 1
-                                         e.HasMorePages = index < document.Pages.Count
+                                         e.HasMorePages = index <= last
                                      End Sub
             pd.Print()
         End Using

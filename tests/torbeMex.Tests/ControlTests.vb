@@ -90,6 +90,9 @@ Public Class ControlTests
         Assert.False(grid.IsLockCell(0, 0))
         grid.ActivateCell(0, 2)
         Assert.Equal(2, grid.CurrentCell.RowIndex)
+        Dim mode As DataGridViewEditMode = grid.EditMode
+        grid.ActivateCell(0, 9)
+        Assert.Equal(mode, grid.EditMode)
         Assert.True(grid.DeleteAllRows())
         Assert.Equal(0, grid.MaxRows)
     End Sub
@@ -126,6 +129,8 @@ Public Class ControlTests
         tb.Text = "9999"
         tb.SelectionStart = 4
         Assert.False(KeyAccepted(tb, "1"c))
+        Dim hundred As USNumberTextBox = Hosted(New USNumberTextBox With {.MinValue = 100, .MaxValue = 999})
+        Assert.True(KeyAccepted(hundred, "1"c))
         tb.DisplayFormat = "#,##0"
         tb.Value = 1234
         Assert.Equal("1,234", tb.Text)
@@ -179,6 +184,14 @@ Public Class ControlTests
             KeyAccepted(masked, c)
         Next
         Assert.Equal("2024/03/05", masked.Text)
+        masked.Select(5, 2)
+        Ui.CallPrivate(masked, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+        Assert.Equal("2024/__/05", masked.Text)
+        Assert.Equal(5, masked.SelectionStart)
+        Ui.CallPrivate(masked, "OnLeave", EventArgs.Empty)
+        Assert.Equal("2024/__/05", masked.Text)
+        masked.Text = "x"
+        Assert.Equal("____/__/__", masked.Text)
     End Sub
 
     <Fact>
@@ -190,5 +203,20 @@ Public Class ControlTests
         tb.Text = "2019/12"
         Assert.NotEqual("2019/12", tb.Text)
         Assert.False(KeyAccepted(tb, "x"c))
+        Dim masked As USMonthTextBox = Hosted(New USMonthTextBox With {.Masked = True, .Text = "2024/03", .ReadOnly = True})
+        masked.Select(5, 2)
+        Ui.CallPrivate(masked, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+        Assert.Equal("2024/03", masked.Text)
+    End Sub
+
+    <Fact>
+    Public Sub L8_ReadOnlyBoxesStillRaiseLeave()
+        For Each tb As TextBox In {New USNumberTextBox(), New USStringTextBox(), New USDateTextBox(), New USMonthTextBox()}
+            Dim left As Integer = 0
+            AddHandler Hosted(tb).Leave, Sub() left += 1
+            tb.ReadOnly = True
+            Ui.CallPrivate(tb, "OnLeave", EventArgs.Empty)
+            Assert.True(1 = left, tb.GetType().Name)
+        Next
     End Sub
 End Class

@@ -171,6 +171,28 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
+    Public Sub J3_SaveChecksEveryBoxFirstAndRecoversFromAFailedUpdate()
+        Dim frm As frmMain = Ui.StartMain()
+        Try
+            Ui.EnterCell(frm, 0, 0, "TSC002")
+            frm.txtJuchuD.Text = ""
+            Save(frm)
+            Assert.Equal({"受注日を入力して下さい"}, Ui.Messages.ToArray())
+            Assert.Empty(Rows(1))
+            frm.txtJuchuD.Text = "2024/03/06"
+            MyModule.DJUCHU.Columns("KENMEI").ReadOnly = True
+            Save(frm)
+            Assert.Equal(2, Ui.Messages.Count)
+            Assert.NotEqual("登録しました。", Ui.Messages(1))
+            Assert.True(frm.Enabled)
+            Assert.Equal(Cursors.Default, frm.Cursor)
+        Finally
+            MyModule.DJUCHU.Columns("KENMEI").ReadOnly = False
+            Ui.CloseMain(frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J4_EditLoadsAnOrderAndReplacesItsRows()
         Dim frm As frmMain = Ui.StartMain()
         Try

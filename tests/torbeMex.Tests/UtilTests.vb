@@ -94,6 +94,8 @@ Public Class UtilTests
         Assert.Equal({"1", "x,y", ""}, fields)
         Assert.True(Util.Csv2String("1,2""", ",", fields))
         Assert.Equal({"1", "2"""}, fields)
+        Assert.True(Util.Csv2String("1,a""b""", ",", fields))
+        Assert.Equal({"1", "a""b"""}, fields)
     End Sub
 
     <Fact>
