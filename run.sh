@@ -3,7 +3,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 bash stubs/printer/start-printer.sh >/dev/null
-dotnet build 002_torbeMex/src/torbeMex.vbproj -v q -nologo >/dev/null
+dotnet build torbeMex/torbeMex.vbproj -v q -nologo >/dev/null
 export FONTCONFIG_FILE="$PWD/stubs/fonts/fonts.conf"
-cd 002_torbeMex/src/bin/Debug/net48
+cd torbeMex/bin/Debug/net48
 LANG=ja_JP.UTF-8 MONO_IOMAP=all exec mono torbeMex.exe "$@"
