@@ -109,8 +109,7 @@ Public Class USForm
 
     Public Sub WriteFormSize()
 
-        Dim c As String
-        Dim intResult As Integer
+        Dim iniFileName As String
         Dim wPath As String
 
         '実行しているアセンブリのパス
@@ -125,35 +124,34 @@ Public Class USForm
         ' first comma, and nothing is done when there is no comma or the comma comes first.
         If InStr(wFile, ",") - 1 <= 0 Then Exit Sub
         wFile = Mid(wFile, 1, InStr(wFile, ",") - 1)
-        c = wPath & wFile & ".INI"
+        iniFileName = wPath & wFile & ".INI"
 
-        Dim strSection As String
         Dim strKey As String
+        Dim strValue As String
 
-        strSection = Me.Name
+        strKey = Me.Name
 
         ' While the form is maximised or minimised its bounds are not the normal ones, so the last
         ' normal bounds from strOldSize are saved with 1 or 0 appended. strOldSize ends in a
         ' comma, so this gives five fields, e.g. "100,200,300,400,1".
         If Me.WindowState = FormWindowState.Maximized Then
-            strKey = strOldSize & "1"
+            strValue = strOldSize & "1"
         ElseIf Me.WindowState = FormWindowState.Minimized Then
-            strKey = strOldSize & "0"
+            strValue = strOldSize & "0"
         Else
             ' Normal state saves Top, Left, Height, Width, then 0.
-            strKey = Me.Top & "," & Me.Left & "," & Me.Height & "," & Me.Width & "," & CInt(Me.WindowState)
+            strValue = Me.Top & "," & Me.Left & "," & Me.Height & "," & Me.Width & "," & CInt(Me.WindowState)
         End If
 
         ' The section is "Form" with one key per form Name, so forms sharing a Name share one
         ' entry.
-        intResult = WritePrivateProfileString("Form", strSection, strKey, c)
+        WritePrivateProfileString("Form", strKey, strValue, iniFileName)
 
     End Sub
 
     Public Sub AdjustFormSizeAsLast()
 
-        Dim c As String
-        Dim intResult As Integer
+        Dim iniFileName As String
         Dim wPath As String
 
         '実行しているアセンブリのパス
@@ -163,18 +161,18 @@ Public Class USForm
         wFile = System.Reflection.Assembly.GetEntryAssembly().FullName
         If InStr(wFile, ",") - 1 <= 0 Then Exit Sub
         wFile = Mid(wFile, 1, InStr(wFile, ",") - 1)
-        c = wPath & wFile & ".INI"
+        iniFileName = wPath & wFile & ".INI"
 
-        Dim strSection As String
         Dim strKey As String
+        Dim strValue As String
 
-        strSection = Me.Name
+        strKey = Me.Name
 
-        strKey = ReadIni(c, "Form", strSection, "")
-        If Trim(strKey) = "" Then Exit Sub
+        strValue = ReadIni(iniFileName, "Form", strKey, "")
+        If Trim(strValue) = "" Then Exit Sub
 
         Dim wSize As String
-        wSize = Trim(strKey)
+        wSize = Trim(strValue)
 
         Dim wCount As Integer = 0
         Dim i As Integer = 1

@@ -286,27 +286,27 @@ Public Class USGrid
     Public Function WriteColWidth() As Boolean
         '機能：Gridの列名と列幅をINIファイルに保存する
         Dim iniFileName As String = ""
-        Dim strSection As String = ""
+        Dim strKey As String = ""
         Dim strVal As String = ""
         Dim n As Integer = 0
         Dim retCode As Long = 0
-        Dim exeName As String = ""
-        Dim extName As String = ""
+        Dim wPath As String = ""
+        Dim wFile As String = ""
         Try
             ' The INI file lives in the folder of the assembly holding this control. It is named
             ' after the entry assembly's simple name, the text before the first comma of FullName.
-            exeName = System.Reflection.Assembly.GetExecutingAssembly().Location
-            exeName = Mid(exeName, 1, InStrRev(exeName, "\"))
-            extName = System.Reflection.Assembly.GetEntryAssembly().FullName
+            wPath = System.Reflection.Assembly.GetExecutingAssembly().Location
+            wPath = Mid(wPath, 1, InStrRev(wPath, "\"))
+            wFile = System.Reflection.Assembly.GetEntryAssembly().FullName
             ' No usable name means the method returns False without writing.
-            If InStr(extName, ",") - 1 <= 0 Then
+            If InStr(wFile, ",") - 1 <= 0 Then
                 Exit Try
             End If
-            extName = Mid(extName, 1, InStr(extName, ",") - 1)
-            iniFileName = exeName & extName & ".INI"
+            wFile = Mid(wFile, 1, InStr(wFile, ",") - 1)
+            iniFileName = wPath & wFile & ".INI"
             ' The key is the control Name, so grids sharing a Name in one application share one
             ' entry.
-            strSection = Me.Name
+            strKey = Me.Name
 
             For n = 1 To Me.ColumnCount
                 If n > 1 Then
@@ -317,7 +317,7 @@ Public Class USGrid
                 strVal = strVal & CStr(Me.Columns(n - 1).Width)
             Next
             ' retCode is not checked, so True means only that no exception occurred.
-            retCode = WritePrivateProfileString("ColWidth", strSection, strVal, iniFileName)
+            retCode = WritePrivateProfileString("ColWidth", strKey, strVal, iniFileName)
             WriteColWidth = True
         Catch ex As Exception
             WriteColWidth = False
@@ -326,27 +326,27 @@ Public Class USGrid
     Public Function AdjustColWidth() As Boolean
         '機能：INIファイルからGridの列幅を取得する
         Dim iniFileName As String = ""
-        Dim strSection As String = ""
+        Dim strKey As String = ""
         Dim strVal As String
-        Dim exeName As String = ""
-        Dim extName As String = ""
+        Dim wPath As String = ""
+        Dim wFile As String = ""
         Dim buff As String
         Dim colWidth As Integer
         Dim i, ptr As Integer
         Try
-            exeName = System.Reflection.Assembly.GetExecutingAssembly().Location
-            exeName = Mid(exeName, 1, InStrRev(exeName, "\"))
-            extName = System.Reflection.Assembly.GetEntryAssembly().FullName
+            wPath = System.Reflection.Assembly.GetExecutingAssembly().Location
+            wPath = Mid(wPath, 1, InStrRev(wPath, "\"))
+            wFile = System.Reflection.Assembly.GetEntryAssembly().FullName
 
-            If InStr(extName, ",") - 1 <= 0 Then
+            If InStr(wFile, ",") - 1 <= 0 Then
                 Exit Try
             End If
-            extName = Mid(extName, 1, InStr(extName, ",") - 1)
-            iniFileName = exeName & extName & ".INI"
-            strSection = Me.Name
+            wFile = Mid(wFile, 1, InStr(wFile, ",") - 1)
+            iniFileName = wPath & wFile & ".INI"
+            strKey = Me.Name
 
             '列幅を取得する
-            strVal = ReadIni(iniFileName, "ColWidth", strSection)
+            strVal = ReadIni(iniFileName, "ColWidth", strKey)
 
             ' Nothing stored: widths stay as they are.
             If String.IsNullOrEmpty(strVal) Then

@@ -259,11 +259,11 @@ Public Class USMonthTextBox
         If e.KeyChar = "/" Or e.KeyChar = "." Then
             If me_Masked Then e.Handled = True
         ElseIf UCase(e.KeyChar) >= "A" And UCase(e.KeyChar) <= "Z" And Not me_Masked Then
-            Dim cultuure As New System.Globalization.CultureInfo("ja-JP", True)
-            cultuure.DateTimeFormat.Calendar = New System.Globalization.JapaneseCalendar
+            Dim culture As New System.Globalization.CultureInfo("ja-JP", True)
+            culture.DateTimeFormat.Calendar = New System.Globalization.JapaneseCalendar
             ' Letters are allowed only unmasked, and only when they name a Japanese calendar era;
             ' GetEra returns -1 otherwise.
-            If cultuure.DateTimeFormat.GetEra(UCase(e.KeyChar)) < 0 Then
+            If culture.DateTimeFormat.GetEra(UCase(e.KeyChar)) < 0 Then
                 e.Handled = True
             End If
         Else

@@ -21,7 +21,7 @@ Public Class arMain1
     ''' Every field a control binds to by DataField must be registered here, before FetchData
     ''' assigns values to it.
     ''' </summary>
-    Private Sub arMain_DataInitialize(sender As Object, e As EventArgs) Handles MyBase.DataInitialize
+    Private Sub arMain1_DataInitialize(sender As Object, e As EventArgs) Handles MyBase.DataInitialize
         Me.Fields.Add("SYSTIME")
         Me.Fields.Add("KBN")
         Me.Fields.Add("JUCHUNO")
@@ -48,7 +48,7 @@ Public Class arMain1
         Me.Fields.Add("BIKO3")
     End Sub
 
-    Private Sub arMain_FetchData(sender As Object, eArgs As FetchEventArgs) Handles MyBase.FetchData
+    Private Sub arMain1_FetchData(sender As Object, eArgs As FetchEventArgs) Handles MyBase.FetchData
         ' Each FetchData call consumes one row; EOF is signalled once all rows are used, so an
         ' empty table yields no detail rows.
         If aCnt = PrintDt.Rows.Count Then
@@ -123,7 +123,7 @@ Public Class arMain1
     ''' This replaces the designer's zero margins and 8.5 x 11 paper with A4 landscape and 0.2 top
     ''' and left margins; right and bottom stay 0.
     ''' </summary>
-    Private Sub arMain_ReportStart(sender As Object, e As EventArgs) Handles MyBase.ReportStart
+    Private Sub arMain1_ReportStart(sender As Object, e As EventArgs) Handles MyBase.ReportStart
         InitPrint()
     End Sub
 

@@ -37,17 +37,17 @@ Public Class frmDisp
 
     '************************************************************
     '　処理概要：フォームロード
-    '　関 数 名：Private Sub frmMain_Load
+    '　関 数 名：Private Sub frmDisp_Load
     '　戻 り 値：
     '　機能概要：初期表示処理
     '　備    考：
     '************************************************************
-    Private Sub frmMain_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDisp_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         Call InitApp()
 
     End Sub
 
-    Private Sub frmMain_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmDisp_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         ' Reaches the form only because KeyPreview is True in the designer; the click handler does
         ' its own Enabled check.
         If e.KeyData = Keys.F11 Then Call btnF11_Click(btnF11, System.EventArgs.Empty)

@@ -216,7 +216,7 @@ e:
                 ' locked. The other inputs are re-enabled for editing.
                 Panel1.Enabled = False
                 txtJuchuNo.LockText(True, False)
-                SetFromLock(True)
+                SetFormLock(True)
                 mnuPrint.Enabled = True
                 mnuPreview.Enabled = True
             Else
@@ -436,10 +436,10 @@ e:
 
 #Region "Text Events"
     Private Sub Text_Enter(sender As Object, e As EventArgs)
-        Dim ctnr As System.Windows.Forms.TextBox = DirectCast(sender, System.Windows.Forms.TextBox)
-        If ctnr.ReadOnly Then Exit Sub
+        Dim tb As System.Windows.Forms.TextBox = DirectCast(sender, System.Windows.Forms.TextBox)
+        If tb.ReadOnly Then Exit Sub
         ' Resetting Modified and SwEnter on entry means a box left without Enter is not checked.
-        ctnr.Modified = False
+        tb.Modified = False
         SwEnter = 0
     End Sub
     Private Sub Text_KeyPress(sender As Object, e As KeyPressEventArgs)
@@ -472,7 +472,7 @@ e:
     Private Sub radCreate_CheckedChanged(sender As Object, e As EventArgs) Handles radCreate.CheckedChanged
         If radCreate.Checked Then
             txtJuchuNo.LockText(True, False)
-            SetFromLock(True)
+            SetFormLock(True)
             Me.ClearForm()
             mnuPrint.Enabled = True
             mnuPreview.Enabled = True
@@ -484,7 +484,7 @@ e:
             ' Edit and reference modes disable the inputs until CheckJuchuNo loads an existing
             ' order.
             txtJuchuNo.LockText(False, False)
-            SetFromLock(False)
+            SetFormLock(False)
             Me.ClearForm()
             mnuPrint.Enabled = False
             mnuPreview.Enabled = False
@@ -495,7 +495,7 @@ e:
     Private Sub radReference_CheckedChanged(sender As Object, e As EventArgs) Handles radReference.CheckedChanged
         If radReference.Checked Then
             txtJuchuNo.LockText(False, False)
-            SetFromLock(False)
+            SetFormLock(False)
             Me.ClearForm()
             mnuPrint.Enabled = False
             mnuPreview.Enabled = False
@@ -540,7 +540,7 @@ e:
     Private Sub mnuExit_Click(sender As Object, e As EventArgs) Handles mnuExit.Click
         Me.Close()
     End Sub
-    Private Sub mnuInsert_Click(sender As Object, e As EventArgs) Handles cmnuInsert.Click
+    Private Sub cmnuInsert_Click(sender As Object, e As EventArgs) Handles cmnuInsert.Click
         Dim index As Integer
 
         If Grid.MaxRows > 5 Then Exit Sub
@@ -548,7 +548,7 @@ e:
         Grid.Rows.Insert(index, 1)
         Grid.CurrentCell = Grid(0, index)
     End Sub
-    Private Sub mnuDelete_Click(sender As Object, e As EventArgs) Handles cmnuDelete.Click
+    Private Sub cmnuDelete_Click(sender As Object, e As EventArgs) Handles cmnuDelete.Click
         Dim index As Integer
 
         If Grid.MaxRows < 1 Then Exit Sub
@@ -570,7 +570,7 @@ e:
         End If
         CompGoukei()
     End Sub
-    Private Sub mnuCopy_Click(sender As Object, e As EventArgs) Handles cmnuCopy.Click
+    Private Sub cmnuCopy_Click(sender As Object, e As EventArgs) Handles cmnuCopy.Click
         Dim index As Integer
         If Grid.SelectedRows.Count = 0 Then Exit Sub
         ' Each copy replaces the previous one. Values are snapshotted, so later edits to the
@@ -586,7 +586,7 @@ e:
         cmnuPaste.Enabled = (CopiedDetails.Count > 0)
     End Sub
 
-    Private Sub mnuPaste_Click(sender As Object, e As EventArgs) Handles cmnuPaste.Click
+    Private Sub cmnuPaste_Click(sender As Object, e As EventArgs) Handles cmnuPaste.Click
         If IsNothing(CopiedDetails) Or (CopiedDetails.Count = 0) Then
             Exit Sub
         End If
@@ -930,7 +930,7 @@ e:
         Next
 
     End Sub
-    Private Sub SetFromLock(ByVal inLockKbn As Boolean)
+    Private Sub SetFormLock(ByVal inLockKbn As Boolean)
         For Each ctl As Control In Me.Controls
             If Not TypeOf ctl Is System.Windows.Forms.Label And Not TypeOf ctl Is System.Windows.Forms.MenuStrip Then
                 ' Labels, the menu, the order number, the mode panel, and Cancel and Exit keep

@@ -94,7 +94,7 @@ Public Class ReportTests
             Assert.Equal(31, disp.Grid.MaxRows)
             Assert.Equal(9002, disp.Grid(1, 30).Value)
             Dim since As Date = Now.AddSeconds(-1)
-            Ui.Answering(Sub() Ui.CallPrivate(disp, "frmMain_KeyDown", disp, New KeyEventArgs(Keys.F11)), DialogResult.OK, DialogResult.OK)
+            Ui.Answering(Sub() Ui.CallPrivate(disp, "frmDisp_KeyDown", disp, New KeyEventArgs(Keys.F11)), DialogResult.OK, DialogResult.OK)
             Assert.Equal(2, Ui.Messages.Count)
             Assert.NotNull(NewPdf(since))
         Finally
