@@ -1155,7 +1155,6 @@ Public Class Util
         Dim iCount As Integer
         Dim i As Integer
         Dim SetDate As String = ""
-        Dim UseDate As Date = Date.Now
 
         Try
             If Trim(strSource) = "" Then
@@ -1343,7 +1342,6 @@ Public Class Util
         Dim iCount As Integer = 0
         Dim i As Integer
         Dim SetDate As String = ""
-        Dim UseDate As Date = Date.Now
 
         Try
 

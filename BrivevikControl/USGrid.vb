@@ -16,7 +16,6 @@ Public Class USGrid
     End Function
 
     Private Function ReadIni(ByVal strFileName As String, ByVal strSection As String, ByVal strKey As String, Optional ByVal strDefault As String = "") As String
-        Dim lNewLength As Integer
         Dim strBuff As String
         Dim strBuffval As String
         Dim intRetVal As Integer
@@ -25,10 +24,8 @@ Public Class USGrid
         strBuff = Space(1024)
         'INIファイルから情報を取り出す
         intRetVal = GetPrivateProfileString(strSection, strKey, strDefault, strBuff, Len(strBuff), strFileName)
-        'バッファの長さを設定
-        lNewLength = intRetVal
         'データ戻り値に代入
-        strBuffval = Trim(SJISMidB(strBuff, 1, lNewLength))
+        strBuffval = Trim(SJISMidB(strBuff, 1, intRetVal))
         ' Trim also removes the space SJISMidB puts in place of a split double-byte character.
         ReadIni = strBuffval
     End Function
@@ -289,7 +286,6 @@ Public Class USGrid
         Dim strKey As String = ""
         Dim strVal As String = ""
         Dim n As Integer = 0
-        Dim retCode As Long = 0
         Dim wPath As String = ""
         Dim wFile As String = ""
         Try
@@ -316,8 +312,8 @@ Public Class USGrid
                 ' "100,80,120".
                 strVal = strVal & CStr(Me.Columns(n - 1).Width)
             Next
-            ' retCode is not checked, so True means only that no exception occurred.
-            retCode = WritePrivateProfileString("ColWidth", strKey, strVal, iniFileName)
+            ' The result of the write is not checked, so True means only that no exception occurred.
+            WritePrivateProfileString("ColWidth", strKey, strVal, iniFileName)
             WriteColWidth = True
         Catch ex As Exception
             WriteColWidth = False
@@ -361,7 +357,7 @@ Public Class USGrid
                 If i > Me.ColumnCount Or ptr = 0 Then
                     Exit Do
                 End If
-                buff = ParseStringX(ptr, CStr(strVal), ",")
+                buff = ParseStringX(ptr, strVal, ",")
                 If Len(buff) > 0 Then
                     ' A non-numeric entry throws. The method then returns False, and widths
                     ' already applied stay changed.
@@ -487,7 +483,7 @@ Public Class USGrid
                 Return False
             End If
 
-            Me.Rows(rowIndex).Cells(colIndex).Value = CObj(strVal)
+            Me.Rows(rowIndex).Cells(colIndex).Value = strVal
             Return True
         Catch ex As Exception
             Return False

@@ -199,7 +199,7 @@ Module MyModule
             mySR = New System.IO.StreamReader(CsvPath + "MCHIKU.csv", System.Text.Encoding.Default)
             bIsOpenFile = True
             While mySR.Peek() > -1
-                CsvWk = mySR.ReadLine().ToString
+                CsvWk = mySR.ReadLine()
                 ' All double quotes are removed before splitting, so a quoted field that contains
                 ' a comma is split into two fields.
                 CsvWk = Replace(CsvWk, """", "")
@@ -214,7 +214,7 @@ Module MyModule
             mySR = New System.IO.StreamReader(CsvPath + "MTANTO.csv", System.Text.Encoding.Default)
             bIsOpenFile = True
             While mySR.Peek() > -1
-                CsvWk = mySR.ReadLine().ToString
+                CsvWk = mySR.ReadLine()
                 CsvWk = Replace(CsvWk, """", "")
                 Brivevik.Common.Util.Csv2String(CsvWk, ",", CsvArray)
                 MTANTO.Rows.Add(CsvArray)
@@ -227,7 +227,7 @@ Module MyModule
             mySR = New System.IO.StreamReader(CsvPath + "MTORIHIKI.csv", System.Text.Encoding.Default)
             bIsOpenFile = True
             While mySR.Peek() > -1
-                CsvWk = mySR.ReadLine().ToString
+                CsvWk = mySR.ReadLine()
                 CsvWk = Replace(CsvWk, """", "")
                 Brivevik.Common.Util.Csv2String(CsvWk, ",", CsvArray)
                 MTORIHIKI.Rows.Add(CsvArray)
@@ -240,7 +240,7 @@ Module MyModule
             mySR = New System.IO.StreamReader(CsvPath + "MSYOHIN.csv", System.Text.Encoding.Default)
             bIsOpenFile = True
             While mySR.Peek() > -1
-                CsvWk = mySR.ReadLine().ToString
+                CsvWk = mySR.ReadLine()
                 CsvWk = Replace(CsvWk, """", "")
                 Brivevik.Common.Util.Csv2String(CsvWk, ",", CsvArray)
                 MSYOHIN.Rows.Add(CsvArray)
@@ -253,7 +253,7 @@ Module MyModule
             mySR = New System.IO.StreamReader(CsvPath + "DJUCHU.csv", System.Text.Encoding.Default)
             bIsOpenFile = True
             While mySR.Peek() > -1
-                CsvWk = mySR.ReadLine().ToString
+                CsvWk = mySR.ReadLine()
                 CsvWk = Replace(CsvWk, """", "")
                 Brivevik.Common.Util.Csv2String(CsvWk, ",", CsvArray)
                 DJUCHU.Rows.Add(CsvArray)

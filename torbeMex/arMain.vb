@@ -2,7 +2,6 @@ Imports GrapeCity.ActiveReports
 
 Public Class arMain
     Inherits SectionReport
-    Dim FetchFlg As Boolean = False
     Dim aCnt As Integer = 0
     ''' <summary>
     ''' Taken once when the report is built, so every page shows the same output time.

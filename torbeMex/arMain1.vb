@@ -1,7 +1,6 @@
 Imports GrapeCity.ActiveReports.SectionReportModel
 
 Public Class arMain1
-    Dim FetchFlg As Boolean = False
     Dim aCnt As Integer = 0
     ''' <summary>
     ''' Taken once when the report object is created, so every row and page shows the same output

@@ -2,7 +2,6 @@ Option Explicit On
 
 Imports GrapeCity.ActiveReports
 Imports System.Drawing.Printing
-Imports torbeMex.DB
 
 Public Class frmDisp
     Inherits Brivevik.Control.USForm
@@ -125,7 +124,7 @@ Public Class frmDisp
             Dim indexRect As Rectangle = e.CellBounds
             indexRect.Inflate(-2, -2)
             'EメソッドではTextRenderer.DrawText
-            Using noFont As New Font("ＭＳ 明朝", 12, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
+            Using noFont As New Font("ＭＳ 明朝", 12, FontStyle.Regular, GraphicsUnit.Point, 128)
                 TextRenderer.DrawText(e.Graphics,
                     "No.",
                     noFont,
@@ -147,9 +146,6 @@ Public Class frmDisp
     '　備    考：
     '************************************************************
     Private Sub InitGridForm()
-        'グラフィックオブジェクトの作成
-        Dim g As Graphics = Grid.CreateGraphics()
-
         With Grid
             .Font = Me.Font
             .Rows.Clear()
@@ -219,7 +215,6 @@ Public Class frmDisp
             .RowHeadersVisible = True
 
         End With
-        g.Dispose()
     End Sub
 
 

@@ -95,8 +95,6 @@ Public Class frmMain
         Me.Refresh()
     End Sub
     Private Sub InitGridForm()
-        Dim g As Graphics = Grid.CreateGraphics
-
         Grid.Font = Me.Font
         Grid.Rows.Clear()
         Grid.Columns.Clear()
@@ -120,7 +118,6 @@ Public Class frmMain
         Grid.Columns(COL_TANKA).Width = 90
         Grid.Columns(COL_KINGAKU).Width = 120
         Grid.RowHeadersVisible = True
-        g.Dispose()
 
     End Sub
 #Region "CHECK DATA"
@@ -187,7 +184,7 @@ e:
                 txtKenmei.Text = CStrX(lin0("KENMEI"))
                 ' At most five detail lines are loaded, matching the grid limit.
                 Dim i As Integer = lin.Length
-                If i > 5 Then i = 5
+                If i > MAXROWCOUNT Then i = MAXROWCOUNT
                 Grid.Rows.Clear()
                 For j = 0 To i - 1
                     Grid.Rows.Add()
@@ -400,18 +397,16 @@ e:
 
     Private Function CheckGridAllData() As Boolean
         Dim i As Integer
-        Dim rw As Integer
 
-        rw = 5
         If Not CheckInputMeisai() Then Return False
 
         ' SwEnter 2 makes failures show messages. Passing False for modified means product codes
         ' are only checked for existence and names are not overwritten.
         SwEnter = 2
         For i = 0 To Grid.Rows.Count - 1
-            If Not CheckGridText(0, i, Grid(0, i).Value, False) Then
+            If Not CheckGridText(COL_SYOHINCD, i, Grid(COL_SYOHINCD, i).Value, False) Then
                 SwEnter = 0
-                Grid.CurrentCell = Grid(0, i)
+                Grid.CurrentCell = Grid(COL_SYOHINCD, i)
                 Grid.Focus()
                 Return False
             End If
@@ -543,10 +538,10 @@ e:
     Private Sub cmnuInsert_Click(sender As Object, e As EventArgs) Handles cmnuInsert.Click
         Dim index As Integer
 
-        If Grid.MaxRows > 5 Then Exit Sub
+        If Grid.MaxRows > MAXROWCOUNT Then Exit Sub
         index = Grid.CurrentCell.RowIndex
         Grid.Rows.Insert(index, 1)
-        Grid.CurrentCell = Grid(0, index)
+        Grid.CurrentCell = Grid(COL_SYOHINCD, index)
     End Sub
     Private Sub cmnuDelete_Click(sender As Object, e As EventArgs) Handles cmnuDelete.Click
         Dim index As Integer
@@ -564,9 +559,9 @@ e:
         ' restored.
         If Grid.MaxRows = 0 Then
             Grid.RowCount = 1
-            Grid.CurrentCell = Grid(0, 0)
+            Grid.CurrentCell = Grid(COL_SYOHINCD, 0)
         Else
-            Grid.CurrentCell = Grid(0, Grid.CurrentCell.RowIndex)
+            Grid.CurrentCell = Grid(COL_SYOHINCD, Grid.CurrentCell.RowIndex)
         End If
         CompGoukei()
     End Sub
@@ -591,7 +586,7 @@ e:
             Exit Sub
         End If
         ' The grid holds at most five lines. For example, 3 rows plus 3 copied rows is refused.
-        If (Grid.Rows.Count + CopiedDetails.Count > 5) Then
+        If (Grid.Rows.Count + CopiedDetails.Count > MAXROWCOUNT) Then
             MSG = "５行を超えるため、貼り付けることはできません"
             MsgBox(MSG, MsgBoxStyle.Exclamation, Me.Text)
             Return
@@ -606,7 +601,7 @@ e:
         If index > -1 Then
             Dim n As Integer = Grid.Rows.Count
             Dim m As Integer = CopiedDetails.Count
-            Dim k As Integer = 5 - n
+            Dim k As Integer = MAXROWCOUNT - n
             Dim s As Integer
             If m > k Then
                 s = m - k
@@ -626,7 +621,7 @@ e:
             Next
         End If
         CompGoukei()
-        Grid.CurrentCell = Grid(0, index)
+        Grid.CurrentCell = Grid(COL_SYOHINCD, index)
     End Sub
 
     Private Sub btnExit_Click(sender As Object, e As EventArgs) Handles btnExit.Click
@@ -684,7 +679,7 @@ e:
             ' The row menu opens only on a right click in a row header. Insert and paste are
             ' disabled once five rows exist.
             If e.ColumnIndex = -1 And e.RowIndex > -1 Then
-                If Grid.MaxRows >= 5 Then
+                If Grid.MaxRows >= MAXROWCOUNT Then
                     cmnuInsert.Enabled = False
                     cmnuPaste.Enabled = False
                 Else
@@ -821,7 +816,7 @@ e:
         ElseIf s = "単価" Then
             ' Checking the unit price on the last row adds an empty row while there are fewer than
             ' five. For example, leaving the price of row 3 adds row 4.
-            If rw = Grid.MaxRows - 1 And Grid.MaxRows < 5 Then
+            If rw = Grid.MaxRows - 1 And Grid.MaxRows < MAXROWCOUNT Then
                 Grid.Rows.Add()
             End If
         End If
@@ -949,7 +944,6 @@ e:
         If Grid.Rows Is Nothing Or rowIndex < 0 Or rowIndex >= Grid.RowCount Then
             Return New ClipView()
         End If
-        Dim src As System.Windows.Forms.DataGridViewRow = Grid.Rows(rowIndex)
         Dim DetailClip As New ClipView()
         DetailClip.SYOHINCD = CStrX(Grid(COL_SYOHINCD, rowIndex).EditedFormattedValue)
         DetailClip.HINMEI = CStrX(Grid(COL_HINMEI, rowIndex).EditedFormattedValue)
@@ -965,7 +959,6 @@ e:
 
         Try
             '印刷DT作成
-            PrintDt = New DataTable
             ' The print table takes DJUCHU's columns but is filled from the screen, so printing
             ' and preview show unsaved input.
             PrintDt = DJUCHU.Clone
