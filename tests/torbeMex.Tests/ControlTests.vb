@@ -16,7 +16,7 @@ Public Class ControlTests
     End Function
 
     <Fact>
-    Public Sub L1_EnterMovesToTheNextControlAndClearTextBoxReachesContainersOnlyWhenAsked()
+    Public Sub EnterMovesToTheNextControlAndClearTextBoxReachesContainersOnlyWhenAsked()
         Dim frm As New USForm With {.MoveNextByEnter = True}
         Dim tb1 As New TextBox With {.TabIndex = 0}, tb2 As New TextBox With {.TabIndex = 1, .Text = "b"}
         Dim inner As New TextBox With {.Text = "c"}
@@ -40,7 +40,7 @@ Public Class ControlTests
     End Sub
 
     <Fact>
-    Public Sub L1_L2_FormBoundsAndColumnWidthsSurviveARestartOfTheirProgram()
+    Public Sub FormBoundsAndColumnWidthsSurviveARestartOfTheirProgram()
         Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
         Dim ini As String = IO.Path.Combine(dir, "IniCaller.INI")
         IO.File.Delete(ini)
@@ -65,7 +65,7 @@ Public Class ControlTests
     End Function
 
     <Fact>
-    Public Sub L2_RowsAndCells()
+    Public Sub RowsAndCells()
         Dim grid As USGrid = Hosted(New USGrid With {.AllowUserToAddRows = False})
         grid.Columns.Add("a", "a")
         grid.Columns.Add("b", "b")
@@ -98,7 +98,7 @@ Public Class ControlTests
     End Sub
 
     <Fact>
-    Public Sub L3_ActiveColoursSelectAllEssentialMarkAndLock()
+    Public Sub ActiveColoursSelectAllEssentialMarkAndLock()
         Dim tb As USTextBox = Hosted(New USTextBox With {.Text = "abc", .IsEssential = True})
         Ui.CallPrivate(tb, "OnEnter", EventArgs.Empty)
         Assert.Equal(tb.ActiveBackColor, tb.BackColor)
@@ -118,7 +118,7 @@ Public Class ControlTests
     End Sub
 
     <Fact>
-    Public Sub L4_NumberKeysRangeFormatAndMinusColour()
+    Public Sub NumberKeysRangeFormatAndMinusColour()
         Dim tb As USNumberTextBox = Hosted(New USNumberTextBox With {.MaxValue = 9999, .MinValue = 0})
         Assert.False(KeyAccepted(tb, "a"c))
         Assert.False(KeyAccepted(tb, "-"c))
@@ -145,7 +145,7 @@ Public Class ControlTests
     End Sub
 
     <Fact>
-    Public Sub L5_StringFilterConversionSpaceAndByteLength()
+    Public Sub StringFilterConversionSpaceAndByteLength()
         Dim tb As USStringTextBox = Hosted(New USStringTextBox With {.AllowFormat = "A9"})
         Dim e As New KeyPressEventArgs("a"c)
         Ui.CallPrivate(tb, "OnChar", e)
@@ -166,7 +166,7 @@ Public Class ControlTests
     End Sub
 
     <Fact>
-    Public Sub L6_DateCompletionFormatsMaskAndRange()
+    Public Sub DateCompletionFormatsMaskAndRange()
         Dim tb As USDateTextBox = Hosted(New USDateTextBox With {.DisplayFormat = "yyyy/MM/dd", .MinDate = "2020/01/01", .MaxDate = "2030/12/31"})
         tb.Text = "2024/3/5"
         Ui.CallPrivate(tb, "OnLeave", EventArgs.Empty)
@@ -195,7 +195,7 @@ Public Class ControlTests
     End Sub
 
     <Fact>
-    Public Sub L7_MonthFormatAndRange()
+    Public Sub MonthFormatAndRange()
         Dim tb As USMonthTextBox = Hosted(New USMonthTextBox With {.DisplayFormat = "yyyy/MM", .MinMonth = "2020/01"})
         tb.Text = "2024/3"
         Ui.CallPrivate(tb, "OnLeave", EventArgs.Empty)
@@ -210,7 +210,7 @@ Public Class ControlTests
     End Sub
 
     <Fact>
-    Public Sub L8_ReadOnlyBoxesStillRaiseLeave()
+    Public Sub ReadOnlyBoxesStillRaiseLeave()
         For Each tb As TextBox In {New USNumberTextBox(), New USStringTextBox(), New USDateTextBox(), New USMonthTextBox()}
             Dim left As Integer = 0
             AddHandler Hosted(tb).Leave, Sub() left += 1

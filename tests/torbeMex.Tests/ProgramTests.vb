@@ -1,6 +1,6 @@
 Imports torbeMex
 
-''' <summary>The jobs of frmMain and frmDisp, through their own handlers and sample data.</summary>
+''' <summary>What frmMain and frmDisp do, through their own handlers and sample data.</summary>
 Public Class ProgramTests
     Private Shared Function Rows(ByVal no As Integer) As DataRow()
         Return MyModule.DJUCHU.Select("JUCHUNO=" & no, "LINENO")
@@ -11,7 +11,7 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub J1_StartOpensNewOrderWithToday()
+    Public Sub StartOpensNewOrderWithToday()
         Dim frm As frmMain = Ui.StartMain()
         Try
             Assert.True(frm.radCreate.Checked)
@@ -27,7 +27,7 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub J2_ListWindowOpensWithArgumentOneAndIsRefreshedAfterSave()
+    Public Sub ListWindowOpensWithArgumentOneAndIsRefreshedAfterSave()
         Dim frm As frmMain = Ui.StartMain()
         Try
             frm.GetType().GetField("Commands", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(frm, 1)
@@ -46,7 +46,7 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub J3_NewOrderLooksUpMastersComputesAmountsAndSavesUnderNextNumber()
+    Public Sub NewOrderLooksUpMastersComputesAmountsAndSavesUnderNextNumber()
         Dim frm As frmMain = Ui.StartMain()
         Try
             Assert.True(Ui.EnterText(frm, frm.txtTantoCD, "1"))
@@ -78,7 +78,7 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub J3_GridCellsEditWithTheKeyFilterOfTheirColumn()
+    Public Sub GridCellsEditWithTheKeyFilterOfTheirColumn()
         Dim frm As frmMain = Ui.StartMain()
         Try
             frm.Grid.Focus()
@@ -98,7 +98,7 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub J3_EnterOnThePriceOfATypedLineMovesToTheNextLine()
+    Public Sub EnterOnThePriceOfATypedLineMovesToTheNextLine()
         Dim frm As frmMain = Ui.StartMain()
         Try
             frm.Grid.Focus()
@@ -118,7 +118,7 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub J3_UnknownCodesAskAndNoKeepsTheField()
+    Public Sub UnknownCodesAskAndNoKeepsTheField()
         Dim frm As frmMain = Ui.StartMain()
         Try
             Dim ok As Boolean
@@ -143,7 +143,7 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub J3_OrderDateAndDeliveryDateRules()
+    Public Sub OrderDateAndDeliveryDateRules()
         Dim frm As frmMain = Ui.StartMain()
         Try
             Dim ok As Boolean
@@ -171,7 +171,7 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub J3_SaveChecksEveryBoxFirstAndRecoversFromAFailedUpdate()
+    Public Sub SaveChecksEveryBoxFirstAndRecoversFromAFailedUpdate()
         Dim frm As frmMain = Ui.StartMain()
         Try
             Ui.EnterCell(frm, 0, 0, "TSC002")
@@ -193,7 +193,7 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub J4_EditLoadsAnOrderAndReplacesItsRows()
+    Public Sub EditLoadsAnOrderAndReplacesItsRows()
         Dim frm As frmMain = Ui.StartMain()
         Try
             frm.radUpdate.Checked = True
@@ -219,7 +219,7 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub J4_ALoadedCodeStaysThroughEditing()
+    Public Sub ALoadedCodeStaysThroughEditing()
         Dim frm As frmMain = Ui.StartMain()
         Try
             frm.radUpdate.Checked = True
@@ -237,7 +237,7 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub J4_LoadedLinesAreDrawnInTheGrid()
+    Public Sub LoadedLinesAreDrawnInTheGrid()
         Dim frm As frmMain = Ui.StartMain()
         Try
             frm.radUpdate.Checked = True
@@ -259,7 +259,7 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub J5_ReferenceSavesACopyUnderANewNumber()
+    Public Sub ReferenceSavesACopyUnderANewNumber()
         Dim frm As frmMain = Ui.StartMain()
         Try
             frm.radReference.Checked = True
@@ -276,7 +276,7 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub J6_RowMenuInsertsDeletesCopiesAndPastesWithinFiveLines()
+    Public Sub RowMenuInsertsDeletesCopiesAndPastesWithinFiveLines()
         Dim frm As frmMain = Ui.StartMain()
         Try
             frm.radUpdate.Checked = True
@@ -312,7 +312,7 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub J6_RightClickOnARowHeaderOpensTheMenuAndDeletesTheSelectedLines()
+    Public Sub RightClickOnARowHeaderOpensTheMenuAndDeletesTheSelectedLines()
         Dim frm As frmMain = Ui.StartMain()
         Try
             frm.radUpdate.Checked = True
@@ -340,7 +340,7 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub J7_CancelClearsAfterConfirmationAndExitAsks()
+    Public Sub CancelClearsAfterConfirmationAndExitAsks()
         Dim frm As frmMain = Ui.StartMain()
         Try
             frm.txtKenmei.Text = "件名"
@@ -360,7 +360,7 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub J11_CsvOptionLoadsTheFilesAndFallsBackOnABrokenOne()
+    Public Sub CsvOptionLoadsTheFilesAndFallsBackOnABrokenOne()
         Dim dir As String = Application.StartupPath
         Dim ini As String = IO.Path.Combine(dir, "STDPRG.INI")
         Dim csv As String = IO.Path.Combine(dir, "TempCsv")

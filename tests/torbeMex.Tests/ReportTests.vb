@@ -32,7 +32,7 @@ Public Class ReportTests
     End Function
 
     <Fact>
-    Public Sub J8_PreviewShowsTheSlipOfTheTypedOrder()
+    Public Sub PreviewShowsTheSlipOfTheTypedOrder()
         Dim frm As frmMain = TypedOrder()
         Try
             Ui.Answering(Sub() frm.mnuPreview.PerformClick(), DialogResult.OK)
@@ -53,7 +53,7 @@ Public Class ReportTests
     End Sub
 
     <Fact>
-    Public Sub J9_PrintWritesTheSlipToTheChosenPrinter()
+    Public Sub PrintWritesTheSlipToTheChosenPrinter()
         Dim frm As frmMain = TypedOrder()
         Try
             Dim since As Date = Now.AddSeconds(-1)
@@ -67,7 +67,7 @@ Public Class ReportTests
     End Sub
 
     <Fact>
-    Public Sub J10_ListReportGroupsTheListedOrdersAndNumbersItsPages()
+    Public Sub ListReportGroupsTheListedOrdersAndNumbersItsPages()
         MyModule.CreateTempDt()
         For no As Integer = 1 To 30
             MyModule.DJUCHU.Rows.Add("新規", no, "2024/03/01", "東京", 1, "鈴木　一郎", 1, "ＵＳＫ商事　株式会社", "件名" & no, 1, "S1", "おいしいジュース（りんご）", no, "本", 100, no * 100, no, no * 100, "FALSE", "2024/03/04", "", "", "")

@@ -3,7 +3,7 @@ Imports Brivevik.Common
 ''' <summary>Brivevik.Common.Util as a caller uses it.</summary>
 Public Class UtilTests
     <Fact>
-    Public Sub U1_ShiftJisByteStrings()
+    Public Sub ShiftJisByteStrings()
         Assert.Equal(7, Util.SJISLenB("受注ABC"))
         Assert.Equal("注A", Util.SJISMidB("受注ABC", 3, 3))
         Assert.Equal("受 ", Util.SJISLeftB("受注ABC", 3))
@@ -19,7 +19,7 @@ Public Class UtilTests
     End Sub
 
     <Fact>
-    Public Sub U2_Conversions()
+    Public Sub Conversions()
         Assert.Equal("ＡＢ１", Util.ChangeStrWide("AB1"))
         Assert.Equal("AB1", Util.ChangeStrNarrow("ＡＢ１"))
         Assert.Equal("ABC", Util.ChangeStrUpper("abC"))
@@ -29,7 +29,7 @@ Public Class UtilTests
     End Sub
 
     <Fact>
-    Public Sub U3_IniFilesWriteReadRemoveAndDefaults()
+    Public Sub IniFilesWriteReadRemoveAndDefaults()
         Dim ini As String = IO.Path.Combine(IO.Path.GetTempPath(), "util_test.ini")
         IO.File.Delete(ini)
         Try
@@ -55,7 +55,7 @@ Public Class UtilTests
     End Sub
 
     <Fact>
-    Public Sub U4_Dates()
+    Public Sub Dates()
         Assert.Equal(#3/1/2024#, Util.StartOfMonth(#3/15/2024#))
         Assert.Equal(#2/29/2024#, Util.EndOfMonth(#2/10/2024#))
         Assert.Equal("R06/03/05", Util.FormatDate(#3/5/2024#, "gee/MM/dd"))
@@ -72,7 +72,7 @@ Public Class UtilTests
     End Sub
 
     <Fact>
-    Public Sub U5_Numbers()
+    Public Sub Numbers()
         Assert.Equal(1200D, Util.Round(1234.567D, 2, 0))
         Assert.Equal(1234.57D, Util.Round(1234.567D, -2, 1))
         Assert.Equal(3D, Util.Round(2.5D, 0, 2))
@@ -86,7 +86,7 @@ Public Class UtilTests
     End Sub
 
     <Fact>
-    Public Sub U6_Csv()
+    Public Sub Csv()
         Assert.Equal("""a"",""b""", Util.String2Csv({"a", "b"}, ","))
         Assert.Equal("a|b", Util.String2Csv({"a", "b"}, "|", False))
         Dim fields() As String = Nothing
@@ -99,7 +99,7 @@ Public Class UtilTests
     End Sub
 
     <Fact>
-    Public Sub U7_WriteLogRotatesToBak()
+    Public Sub WriteLogRotatesToBak()
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "utillog")
         IO.Directory.CreateDirectory(dir)
         Dim log As String = IO.Path.Combine(dir, "app.log")
@@ -115,7 +115,7 @@ Public Class UtilTests
     End Sub
 
     <Fact>
-    Public Sub U8_Environment()
+    Public Sub AddressLoginNameAndShell()
         Assert.NotEqual("", Util.GetIPAddress())
         Assert.StartsWith(Environment.UserName, Util.GetLoginName())
         Assert.Equal(1, Util.WaitShell("true"))
